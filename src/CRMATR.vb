@@ -180,7 +180,7 @@ Public Class CRMATR
             matModoSituacao = Value
 
             ' Out-of-range values fall back to showing only active records.
-            If matModoSituacao < 0 Or matModoSituacao > crEnumUltimaSituacao.cr2UltSitTodos Then
+            If matModoSituacao < 0 Or matModoSituacao > crEnumUltimaSituacao.cr2UltSitAmbos Then
                 matModoSituacao = crEnumUltimaSituacao.cr0UltSitSoAtivos
             End If
 
@@ -345,6 +345,14 @@ Public Class CRMATR
 
     <Browsable(False), _
      DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> _
+    Public WriteOnly Property CR_iCodEmpresa() As String
+        Set(ByVal Value As String)
+            matCodEmpresa = Value
+        End Set
+    End Property
+
+    <Browsable(False), _
+     DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> _
     Public WriteOnly Property CR_iUsrID() As String
         Set(ByVal Value As String)
             matUsrID = Value
@@ -453,7 +461,7 @@ Public Class CRMATR
             oMatrN.FixTipoFisJur = PROP.FixTipoDePessoa
             ' The situation filter is forced to all situations here, whatever CR_iModoSituacao
             ' holds, so dismissed records are found too.
-            oMatrN.SetUltSit = crEnumUltimaSituacao.cr2UltSitTodos
+            oMatrN.SetUltSit = crEnumUltimaSituacao.cr2UltSitAmbos
             oMatrN.CodEmpresa = matCodEmpresa
             '
             'Verifica se deve restringir por filial
@@ -862,7 +870,7 @@ Trata_Erro:
             matEspacoMatricula = crEnumEspacoEndMatricula.cr0EEMPorEmpresa
         End If
 
-        If matModoSituacao < 0 Or matModoSituacao > crEnumUltimaSituacao.cr2UltSitTodos Then
+        If matModoSituacao < 0 Or matModoSituacao > crEnumUltimaSituacao.cr2UltSitAmbos Then
             matModoSituacao = crEnumUltimaSituacao.cr0UltSitSoAtivos
         End If
 
@@ -892,7 +900,7 @@ Trata_Erro:
         End If
 
         PROP.OrdemDefault = matOrdemDefault
-        PROP.UsrSupervisor = matUsrGrupo
+        PROP.UsrSupervisor = matUsrSupervisor
         PROP.UsrID = matUsrID
         PROP.UsrRestricao = matUsrRestricao
 
@@ -945,6 +953,44 @@ Trata_Erro:
     '
     ' Metodos para uso no mecanismo interno do controle.
     '
+    Private Sub cmdExecuta_Click() Handles cmdExecuta.Click
+        Dim sNroMatr As String
+
+        ' Only an initialised control looks anyone up.
+        If Not matComponenteAtivado Then
+            matMatrDireta = False
+            Exit Sub
+        End If
+
+        ' A number typed with Enter is looked up directly; the button opens the search screen.
+        If matMatrDireta Then
+            sNroMatr = txNroMatInscricao.Text
+        Else
+            sNroMatr = ""
+        End If
+        matMatrDireta = False
+
+        If Not sExibe(sNroMatr) Then
+            ErroEventDispatcher.Raise(Me, "Erro", matCodErro, matMsgErro, "CRMATR.cmdExecuta_Click", matTipoErro)
+            Exit Sub
+        End If
+
+        ' A dialog closed without a choice leaves the box and the labels as they were.
+        If matResposta Then
+            matLoading = True
+            txNroMatInscricao.Text = matNroMatricula
+            matLoading = False
+            matMatricAnterior = txNroMatInscricao.Text
+
+            lblFilial.Caption = "Filial: " & matFilialNro & "-" & CR_fGetFilial(matFilialNro)
+            lblTpPessoa.Caption = "Tipo: " & matTpPessoaCodigo & "-" & matTpPessoaDenom
+            lblNome.Caption = matNomePessoa
+        End If
+
+        VBLibrary.Events.VB6BooleanEventDispatcher.Raise(Me, "Resposta", matResposta)
+
+    End Sub
+
     Private Sub txNroMatInscricao_Change() Handles txNroMatInscricao.Change
         On Error Resume Next
 
@@ -1025,7 +1071,7 @@ Trata_Erro:
         ' The -1 values are sentinels that CR_Inicializa rejects until the host sets real values.
         matDBClasse = -1
         matEspacoMatricula = crEnumEspacoEndMatricula.cr0EEMPorEmpresa
-        matUsrGrupo = -1
+        matUsrSupervisor = -1
         matUsrRestricao = -1
         gfCarregado = False
 

@@ -425,7 +425,7 @@ Public Class oPickList
             ' table is empty. It decides between numeric and text ordering below.
             BoP = True
             Do While Not mvarDset.EOF
-                If Not IsNull(mvarDset.Fields("CodCargo").Value) Then
+                If Not VBLibrary.VB6VariantMethods.IsNull6(mvarDset.Fields("CodCargo").Value) Then
                     If IsNumeric(mvarDset.Fields("CodCargo").Value) Then
                         mvarDset.MoveNext()
                     Else

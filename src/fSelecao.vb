@@ -375,6 +375,143 @@ TrataErro:
 	
 	
 	
+	''' <summary>
+	''' Lists in TWPessoa the people that the screen asks for: mvarModoBusca 0 a block (the next block of
+	''' mvarTipoPessoa when mvarArgumento holds the key to go on from), 1 by name, 2 by CPF and 3 by
+	''' selection process. No row leaves the root alone; an error closes the form with PROP.Retorno 1.
+	''' </summary>
+	Private Sub sMontaLista()
+		
+		Dim oNode As VBLibrary.VB6Node
+		Dim oNodeP As VBLibrary.VB6Node
+		Dim sTpPess As String
+		Dim sArgumento As String
+		Dim sChave As String
+		Dim sTipos As String
+		Dim sSituacao As String
+		
+		On Error GoTo TrataErro
+		
+		sTpPess = ""
+		sArgumento = ""
+		sChave = ""
+		sTipos = ""
+		sSituacao = ""
+		
+		Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbHourglass
+		
+		Dim withExpr As VBLibrary.VB6TreeView = Me.TWPessoa
+		withExpr.Nodes.Clear()
+		withExpr.Style = VBLibrary.MSComctlLib.TreeStyleConstants.tvwTreelinesPlusMinusPictureText
+		withExpr.Indentation = 2
+		withExpr.LabelEdit = VBLibrary.MSComctlLib.LabelEditConstants.tvwManual
+		oNode = withExpr.Nodes.Add(Nothing, 2, "Root", If(MATRBib.PROP.Candidato = 1, "Candidatos", "Colaboradores") & If(MATRBib.PROP.FilialNro = 0, " - Empresa", " - Filial " & VBLibrary.VB6Methods.Format6(MATRBib.PROP.FilialNro, "000#", 0, 0)), 0, 0)
+		
+		oNode.Image = 3
+		oNode.Expanded = True
+		
+		' The argument of each mode: the block's key, the name with the wildcard after it (starting
+		' with) or around it (anywhere), the CPF, or the selection process.
+		mvarNomeReduz = 0
+		If mvarModoBusca = 0 Then
+			sArgumento = mvarArgumento
+		ElseIf mvarModoBusca = 1 Then
+			If optArgum(0).Value Then
+				sArgumento = txArgumento.Text & mvarCuringa
+			Else
+				sArgumento = mvarCuringa & txArgumento.Text & mvarCuringa
+			End If
+			mvarNomeReduz = chkReduzido.Value
+		ElseIf mvarModoBusca = 2 Then
+			sArgumento = txeArgumentoCPF.Text
+		Else
+			sArgumento = mvarCodProcSeletivo
+		End If
+		
+		With MATRBib.oMatr
+			.CodEmpresa = MATRBib.PROP.CodigoEmpresa
+			.NroFilial = MATRBib.PROP.FilialNro
+			' The next block goes on with the type whose node was clicked.
+			If mvarModoBusca = 0 And mvarArgumento <> "" And mvarTipoPessoa <> "" Then
+				.TipoPessoa = mvarTipoPessoa
+			Else
+				.TipoPessoa = MATRBib.PROP.TipoPessoaCodigo
+			End If
+			.Candidato = MATRBib.PROP.Candidato
+			.SetUltSit = CShort(MATRBib.PROP.ModoSituacao)
+			.CodCargo = mvarCodCargo
+			.CodLotacao = mvarCodLotac
+			.RelDtAdm = mvarRelAdm
+			.DataAdmissao = txSelDtAdm.Text
+			.RelDtDem = mvarRelDem
+			.DataDemissao = txSelDtDem.Text
+			.OrdemSet = If(optOrdem(1).Value, 1, 0)
+			.FixTipoFisJur = MATRBib.PROP.FixTipoDePessoa
+			.FixTipoCadastro = MATRBib.PROP.FixTipoCadastro
+			.StringRestricao = MATRBib.PROP.StringRestricao
+			.MontaSetMat(mvarTamBloco, sArgumento, mvarModoBusca, mvarNomeReduz)
+			
+			If .Retorno = 2 Then
+				MATRBib.PROP.CodErro = .CodErro
+				MATRBib.PROP.MsgErro = .MsgErro
+				MATRBib.PROP.TipoErro = .TipoErro
+				
+				GoTo SaiErro
+			End If
+			Do While .Retorno = 0
+				sTpPess = .TipoPessoa
+				' The key of the row in the order of the list: the next block goes on from the
+				' last one, and each type keeps its first and last.
+				If optOrdem(1).Value Then
+					sChave = .NomeExtenso
+				Else
+					sChave = CStr(.NroMatrExterno)
+				End If
+				' The rows come ordered by number or by name, not by type, so a type's node is
+				' added the first time the type comes.
+				If InStr(sTipos, "|" & sTpPess & "|") = 0 Then
+					sTipos = sTipos & "|" & sTpPess & "|"
+					oNodeP = TWPessoa.Nodes.Add("Root", 4, "T" & sTpPess, .TipoPessoa & "-" & .TipoPessoaDenominacao, 0, 0)
+					oNodeP.Tag = sTpPess
+					oNodeP.Image = 4
+					sSetArgBloco(sTpPess, 0, sChave)
+				End If
+				sSetArgBloco(sTpPess, 1, sChave)
+				mvarMaxArg = sChave
+				If MATRBib.PROP.Candidato = 0 Then
+					If .UltSituacao <> "3" Then
+						sSituacao = "Ativ -"
+					Else
+						sSituacao = "Dem -"
+					End If
+				Else
+					sSituacao = ""
+				End If
+				oNode = TWPessoa.Nodes.Add("T" & sTpPess, 4, "P" & sTpPess & CStr(.CodPessoa), sSituacao & "(" & CStr(.NroMatrExterno) & ")-" & .NomeExtenso, 0, 0)
+				oNode.Tag = CStr(.CodPessoa)
+				oNode.Image = 1
+				oNode.Expanded = True
+				.LeProximo()
+				VBLibrary.VB6Methods.DoEvents6()
+			Loop
+		End With
+		MATRBib.PROP.Retorno = 0
+		
+		Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
+		
+		Exit Sub
+		
+TrataErro: 
+		MATRBib.PROP.CodErro = Err.Number
+		MATRBib.PROP.MsgErro = Err.Description
+		MATRBib.PROP.TipoErro = 0
+SaiErro: 
+		MATRBib.PROP.Retorno = 1
+		Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
+		VBLibrary.VB6Methods.Unload6(Me)
+		
+	End Sub
+	
 	Private Sub sMontaListaInd()
 		
 		Dim oNode As VBLibrary.VB6Node
