@@ -5,19 +5,25 @@
 '   %n  % n      a number, written plainly: "%", optional spaces, optional "-", digits, optional
 '                ".digits". A "%" not followed by a number is copied as it is.
 '   @date        a date as a masked box gives it, ddmmyyyy or dd/mm/yyyy, written as an ISO date
-'                literal such as '2024-03-15'. An "@" not followed by a digit is copied as it is.
+'                literal such as '2024-03-15' (the database rejects a day that does not exist).
+'                Anything else after an "@" is copied as it is.
 ' Text inside quotes ('...' or "...") already in the SQL is copied untouched.
 Option Strict Off
 Option Explicit On
 
-Imports System.Text
+Imports System.Text.RegularExpressions
 
 Namespace CRSql80
 
     Public Class CRSql
 
-        Private mvarDBClasse As Short
-        Private mvarDBEsquema As String = ""
+        ' One alternative per case above, tried left to right; the text between matches is copied.
+        Private Shared ReadOnly mvarMarcadores As New Regex(
+            "'[^']*(?:'|\z)|""[^""]*(?:""|\z)" &
+            "|\$\[(?<texto>[^\]]*)\]|(?<aberto>\$\[)" &
+            "|% *(?<numero>-?\d+(?:\.\d+)?)" &
+            "|@(?<dia>\d\d)(?<barra>/?)(?<mes>\d\d)\k<barra>(?<ano>\d{4})")
+
         Private mvarSQLGerado As String = ""
         Private mvarMsgErro As String = ""
 
@@ -26,25 +32,11 @@ Namespace CRSql80
         ''' markers are written the same way for every class.
         ''' </summary>
         Public Property CR_DBClasse() As Short
-            Get
-                CR_DBClasse = mvarDBClasse
-            End Get
-            Set(ByVal Value As Short)
-                mvarDBClasse = Value
-            End Set
-        End Property
 
         ''' <summary>
         ''' The database schema. Kept for the callers; the SQL is not qualified with it.
         ''' </summary>
         Public Property CR_DBEsquema() As String
-            Get
-                CR_DBEsquema = mvarDBEsquema
-            End Get
-            Set(ByVal Value As String)
-                mvarDBEsquema = If(Value, "")
-            End Set
-        End Property
 
         ''' <summary>
         ''' The SQL of the last successful CR_Traduz ("" after a failure).
@@ -66,146 +58,33 @@ Namespace CRSql80
 
         ''' <summary>
         ''' Translates the markers of pSql into CR_SQLGerado. Returns False, with CR_MsgErro set, for
-        ''' a "$[" without "]" or an "@" date that is not a valid date. pMostraErro is accepted for
-        ''' the callers' sake; this stand-in never shows a message box.
+        ''' a "$[" without "]". pMostraErro is accepted for the callers' sake; this stand-in never
+        ''' shows a message box.
         ''' </summary>
         Public Function CR_Traduz(ByVal pSql As String, ByVal pMostraErro As Boolean) As Boolean
-            Dim sb As New StringBuilder
-            Dim i As Integer
-            Dim j As Integer
-            Dim n As Integer
-            Dim c As Char
+            Dim iAberto As Integer = -1
+            Dim sSql As String
 
-            mvarSQLGerado = ""
-            mvarMsgErro = ""
-            If pSql Is Nothing Then pSql = ""
-            n = pSql.Length
-            i = 0
-
-            Do While i < n
-                c = pSql(i)
-                If c = "'"c OrElse c = """"c Then
-                    ' A quoted literal or identifier is copied whole. A doubled quote inside just
-                    ' closes and reopens it, which copies the same way.
-                    j = pSql.IndexOf(c, i + 1)
-                    If j < 0 Then j = n - 1
-                    sb.Append(pSql, i, j - i + 1)
-                    i = j + 1
-
-                ElseIf c = "$"c AndAlso i + 1 < n AndAlso pSql(i + 1) = "["c Then
-                    j = pSql.IndexOf("]"c, i + 2)
-                    If j < 0 Then
-                        mvarMsgErro = "Marcador $[ sem o ] de fechamento na posição " & CStr(i + 1) & " do SQL."
-                        CR_Traduz = False
-                        Exit Function
+            sSql = mvarMarcadores.Replace(pSql,
+                Function(m As Match) As String
+                    If m.Groups("texto").Success Then Return "'" & m.Groups("texto").Value.Replace("'", "''") & "'"
+                    If m.Groups("numero").Success Then Return m.Groups("numero").Value
+                    If m.Groups("ano").Success Then
+                        Return "'" & m.Groups("ano").Value & "-" & m.Groups("mes").Value & "-" & m.Groups("dia").Value & "'"
                     End If
-                    sb.Append("'"c)
-                    sb.Append(pSql.Substring(i + 2, j - i - 2).Replace("'", "''"))
-                    sb.Append("'"c)
-                    i = j + 1
+                    If m.Groups("aberto").Success AndAlso iAberto < 0 Then iAberto = m.Index
+                    Return m.Value
+                End Function)
 
-                ElseIf c = "%"c Then
-                    Dim sNumero As String = ""
-                    Dim iFim As Integer = fLeNumero(pSql, i + 1, sNumero)
-                    If iFim < 0 Then
-                        sb.Append(c)
-                        i = i + 1
-                    Else
-                        ' "x - %-1" must not become the comment "x --1".
-                        If sNumero.StartsWith("-") AndAlso sb.Length > 0 AndAlso "+-*/<>=~!@#%^&|`?".IndexOf(sb(sb.Length - 1)) >= 0 Then
-                            sb.Append(" "c)
-                        End If
-                        sb.Append(sNumero)
-                        i = iFim
-                    End If
-
-                ElseIf c = "@"c AndAlso i + 1 < n AndAlso Char.IsDigit(pSql(i + 1)) Then
-                    j = i + 1
-                    Do While j < n AndAlso (Char.IsDigit(pSql(j)) OrElse pSql(j) = "/"c)
-                        j = j + 1
-                    Loop
-                    Dim sData As String = pSql.Substring(i + 1, j - i - 1)
-                    Dim sIso As String = fDataIso(sData)
-                    If sIso = "" Then
-                        mvarMsgErro = "Data inválida no marcador @" & sData & " (posição " & CStr(i + 1) & " do SQL)."
-                        CR_Traduz = False
-                        Exit Function
-                    End If
-                    sb.Append("'"c).Append(sIso).Append("'"c)
-                    i = j
-
-                Else
-                    sb.Append(c)
-                    i = i + 1
-                End If
-            Loop
-
-            mvarSQLGerado = sb.ToString()
-            CR_Traduz = True
-        End Function
-
-        ''' <summary>
-        ''' Reads the number after a "%" starting at pInicio: spaces, an optional "-", digits and an
-        ''' optional ".digits". Returns the index after it, or -1 when no number is there.
-        ''' </summary>
-        Private Shared Function fLeNumero(ByVal pSql As String, ByVal pInicio As Integer, ByRef pNumero As String) As Integer
-            Dim k As Integer = pInicio
-            Dim iDigitos As Integer
-            Dim n As Integer = pSql.Length
-
-            Do While k < n AndAlso pSql(k) = " "c
-                k = k + 1
-            Loop
-            Dim iComeco As Integer = k
-            If k < n AndAlso pSql(k) = "-"c Then k = k + 1
-            iDigitos = k
-            Do While k < n AndAlso Char.IsDigit(pSql(k))
-                k = k + 1
-            Loop
-            If k = iDigitos Then
-                fLeNumero = -1
-                Exit Function
-            End If
-            If k + 1 < n AndAlso pSql(k) = "."c AndAlso Char.IsDigit(pSql(k + 1)) Then
-                k = k + 1
-                Do While k < n AndAlso Char.IsDigit(pSql(k))
-                    k = k + 1
-                Loop
-            End If
-            pNumero = pSql.Substring(iComeco, k - iComeco)
-            fLeNumero = k
-        End Function
-
-        ''' <summary>
-        ''' "15032024" or "15/03/2024" gives "2024-03-15"; anything else, or a day that does not
-        ''' exist, gives "".
-        ''' </summary>
-        Private Shared Function fDataIso(ByVal pData As String) As String
-            Dim iDia As Integer
-            Dim iMes As Integer
-            Dim iAno As Integer
-            Dim sPartes() As String
-
-            fDataIso = ""
-            If pData.IndexOf("/"c) < 0 Then
-                If pData.Length <> 8 Then Exit Function
-                iDia = CInt(pData.Substring(0, 2))
-                iMes = CInt(pData.Substring(2, 2))
-                iAno = CInt(pData.Substring(4, 4))
+            If iAberto >= 0 Then
+                mvarSQLGerado = ""
+                mvarMsgErro = "Marcador $[ sem o ] de fechamento na posição " & CStr(iAberto + 1) & " do SQL."
+                CR_Traduz = False
             Else
-                sPartes = pData.Split("/"c)
-                If sPartes.Length <> 3 Then Exit Function
-                If sPartes(0).Length < 1 OrElse sPartes(0).Length > 2 Then Exit Function
-                If sPartes(1).Length < 1 OrElse sPartes(1).Length > 2 Then Exit Function
-                If sPartes(2).Length <> 4 Then Exit Function
-                iDia = CInt(sPartes(0))
-                iMes = CInt(sPartes(1))
-                iAno = CInt(sPartes(2))
+                mvarSQLGerado = sSql
+                mvarMsgErro = ""
+                CR_Traduz = True
             End If
-
-            If iAno < 1 OrElse iMes < 1 OrElse iMes > 12 Then Exit Function
-            If iDia < 1 OrElse iDia > DateTime.DaysInMonth(iAno, iMes) Then Exit Function
-            fDataIso = iAno.ToString("0000") & "-" & iMes.ToString("00") & "-" & iDia.ToString("00")
         End Function
 
     End Class

@@ -155,6 +155,9 @@ Namespace VBLibrary
 
         Protected Overrides Sub OnShown(ByVal e As EventArgs)
             MyBase.OnShown(e)
+            ' Mono's Form.OnLoad puts the form among the open forms, so a form that Load6 loaded
+            ' before Show(1) is one of those that ShowDialog disables, itself included.
+            If Modal And Not Enabled Then Enabled = True
             ' A display without a window manager may not activate the window; VB6 activates a form
             ' that it shows.
             If Not mAtivado Then OnActivated(e)

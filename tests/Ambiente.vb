@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Reflection
+Imports SolvaVia
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -9,7 +10,7 @@ Imports System.Reflection
 ''' databases), a host form holding a CRMATR as a program holds it, and a user's actions on the
 ''' controls.
 ''' </summary>
-Public Module Ambiente
+Friend Module Ambiente
 
     Private mCriado As Boolean
     Private mFalha As Exception
@@ -41,14 +42,20 @@ Public Module Ambiente
         oCn.Close()
     End Sub
 
-    ''' <summary>Runs acao on the form of type T as soon as it is on screen (a modal dialog).</summary>
-    Public Sub AoAbrir(Of T As Form)(ByVal acao As Action(Of T))
+    ''' <summary>
+    ''' Runs acao on the form of type T (with that caption, when given) as soon as it is on screen
+    ''' (a modal dialog).
+    ''' </summary>
+    Public Sub AoAbrir(Of T As Form)(ByVal acao As Action(Of T), Optional ByVal pTitulo As String = Nothing)
+        ' Idle comes once the dialog has done what its opening queued (not inside DoEvents6); the
+        ' timer keeps messages, and so Idle, coming.
         Dim oTimer As New Timer With {.Interval = 20}
-        AddHandler oTimer.Tick,
+        Dim fVerifica As EventHandler = Nothing
+        fVerifica =
             Sub()
-                Dim oForm As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
-                If oForm Is Nothing Then Exit Sub
-                oTimer.Stop()
+                Dim oForm As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible And (pTitulo Is Nothing OrElse f.Text = pTitulo))
+                If oForm Is Nothing OrElse oForm.Cursor Is Cursors.WaitCursor Then Exit Sub
+                RemoveHandler Application.Idle, fVerifica
                 oTimer.Dispose()
                 Try
                     acao(oForm)
@@ -57,6 +64,7 @@ Public Module Ambiente
                     oForm.Close()
                 End Try
             End Sub
+        AddHandler Application.Idle, fVerifica
         oTimer.Start()
     End Sub
 
@@ -76,6 +84,16 @@ Public Module Ambiente
         pControle.GetType().GetMethod(pMetodo, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(pControle, New Object() {pArgs})
     End Sub
 
+    ''' <summary>
+    ''' Presses "..." on the host's control with block size pBloco in the registry, and runs acao on the
+    ''' search screen once it lists the first block; acao leaves the screen.
+    ''' </summary>
+    Public Sub Pesquisa(ByVal h As Hospedeiro, ByVal acao As Action(Of fSelecao), Optional ByVal pBloco As Integer = 100)
+        Microsoft.Win32.Registry.LocalMachine.CreateSubKey("SOFTWARE\Humanus\8.0\Opcoes").SetValue("TamBlocoBusca", CStr(pBloco))
+        AoAbrir(acao)
+        h.Pesquisa()
+    End Sub
+
     Public Sub Clica(ByVal pControle As Control)
         Dispara(pControle, "OnClick", EventArgs.Empty)
     End Sub
@@ -93,13 +111,13 @@ Public Module Ambiente
         Dispara(pArvore, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(No(pArvore, pChave), MouseButtons.Left, 1, 0, 0))
     End Sub
 
-    ''' <summary>The person nodes of a tree, as their texts, in order.</summary>
+    ''' <summary>The names of the person nodes of a tree, type by type, in order.</summary>
     Public Function Pessoas(ByVal pArvore As VBLibrary.VB6TreeView) As String()
         Dim lTextos As New List(Of String)
         Dim fVisita As Action(Of TreeNodeCollection) =
             Sub(oNos)
                 For Each oNo As TreeNode In oNos
-                    If oNo.Name.StartsWith("P") Then lTextos.Add(oNo.Text)
+                    If oNo.Name.StartsWith("P") Then lTextos.Add(oNo.Text.Substring(oNo.Text.IndexOf(")-") + 2))
                     fVisita(oNo.Nodes)
                 Next
             End Sub
@@ -119,6 +137,7 @@ Public Class Hospedeiro
     Public ReadOnly Erros As New List(Of Integer)
     Public ReadOnly TiposErro As New List(Of Short)
     Public Cancela As Boolean
+    Private ReadOnly mCn As ADODB.Connection = Conexao()
 
     Public Sub New(Optional ByVal pEmpresa As String = "01", Optional ByVal pUsuario As String = "ADMIN", Optional ByVal pSupervisor As Short = 0, Optional ByVal pRestricao As Short = 0)
         Form.Controls.Add(Ctl)
@@ -129,7 +148,7 @@ Public Class Hospedeiro
                                  TiposErro.Add(tipo)
                              End Sub
         AddHandler Ctl.ValidaAntes, AddressOf ValidaAntes
-        Ctl.CR_iDBConexao = Conexao()
+        Ctl.CR_iDBConexao = mCn
         Ctl.CR_iDBClasse = 2
         Ctl.CR_iCodEmpresa = pEmpresa
         Ctl.CR_iUsrID = pUsuario
@@ -165,9 +184,8 @@ Public Class Hospedeiro
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Dim oCn As ADODB.Connection = Ctl.CR_iDBConexao
         Form.Dispose()
-        oCn.Close()
+        mCn.Close()
         VerificaDialogos()
     End Sub
 
