@@ -1,5 +1,5 @@
 -- Sample rows for the example host (run after db/schema.sql): company 01 with branches 1 and 2;
--- person types 01 (Empregado) and 02 (Aprendiz); employees 1001 to 1006, number 1001 held in both
+-- person types 01 (Empregado) and 02 (Aprendiz); employees 1001 to 1005, number 1001 held in both
 -- branches, 1004 dismissed; candidate 2001 approved in selection process PS01; a job and a department.
 INSERT INTO FILIAL VALUES ('01', 1, 'Matriz Sao Paulo'), ('01', 2, 'Filial Recife');
 INSERT INTO TIPO_PESSOA VALUES ('01', 'Empregado', 1, 1, 'A'), ('02', 'Aprendiz', 1, 1, 'A');

@@ -1,7 +1,3 @@
-Imports System.Drawing
-Imports System.Windows.Forms
-Imports SolvaVia
-
 ''' <summary>
 ''' Example host of CRMATR. Command line: [connection string] [company] [user]. The connection string
 ''' (Npgsql format) comes from the first argument or else from the variable SOLVAVIA_PG; the company
