@@ -62,6 +62,7 @@ Public Class PesquisaTests
             Dim sTamanho As String = ""
             AoAbrir(Of fSelecao)(Sub(f)
                                      sTamanho = f.txTamBloco.Text
+                                     f.txTamBloco.Text = "100"
                                      Clica(f.cmdOK)
                                  End Sub)
             h.Pesquisa()
@@ -97,7 +98,7 @@ Public Class PesquisaTests
                             Clica(f.cmdBuscaMat)
                             Assert.Equal({"CARLA DIAS"}, Pessoas(f.TWPessoa))
                             AoAbrir(Of Form)(Sub(m)
-                                                 sTitulo = m.Text
+                                                 sTitulo = m.Text & ": " & CStr(m.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(m))
                                                  m.Close()
                                              End Sub, "Crítica")
                             f.txMatricula.Text = "1x"
@@ -105,7 +106,7 @@ Public Class PesquisaTests
                             Assert.Equal({"CARLA DIAS"}, Pessoas(f.TWPessoa))
                             Clica(f.cmdOK)
                         End Sub)
-            Assert.Equal("Crítica", sTitulo)
+            Assert.Equal("Crítica: Matricula inválida", sTitulo)
         End Using
     End Sub
 
