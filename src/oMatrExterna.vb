@@ -574,7 +574,7 @@ L0:
         End With
 
         If mvarDset.EOF Then
-            mvarRetorno = 2
+            mvarRetorno = 1
         Else
             sMoveDados()
         End If

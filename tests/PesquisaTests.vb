@@ -34,6 +34,25 @@ Public Class PesquisaTests
     End Sub
 
     <Fact>
+    Public Sub PessoaQueSumiuDaListaNaoEDevolvida()
+        Using h As New Hospedeiro
+            h.Ctl.CR_Inicializa()
+            Pesquisa(h, Sub(f)
+                            Executa("UPDATE MATRICULA_EXTERNA SET mteCodPessoa = 60 WHERE mteCodPessoa = 6")
+                            Try
+                                ClicaNo(f.TWPessoa, "P026")
+                            Finally
+                                Executa("UPDATE MATRICULA_EXTERNA SET mteCodPessoa = 6 WHERE mteCodPessoa = 60")
+                            End Try
+                            Assert.Equal(128, MATRBib.PROP.CodErro)
+                            Assert.True(f.Visible)
+                            Clica(f.cmdOK)
+                        End Sub)
+            Assert.Equal({False}, h.Respostas)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ProximoBlocoDeUmTipoERestaura()
         Using h As New Hospedeiro
             h.Ctl.CR_Inicializa()
