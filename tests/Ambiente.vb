@@ -23,7 +23,7 @@ Friend Module Ambiente
         Dim oCn As New ADODB.Connection
         If Not mCriado Then
             oCn.Open(StringBase())
-            oCn.Execute("DROP DATABASE IF EXISTS solvavia_teste")
+            oCn.Execute("DROP DATABASE IF EXISTS solvavia_teste WITH (FORCE)")
             oCn.Execute("CREATE DATABASE solvavia_teste")
             oCn.Close()
             oCn.Open(StringBase() & ";Database=solvavia_teste")
