@@ -400,15 +400,7 @@ TrataErro:
 		
 		Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbHourglass
 		
-		Dim withExpr As VBLibrary.VB6TreeView = Me.TWPessoa
-		withExpr.Nodes.Clear()
-		withExpr.Style = VBLibrary.MSComctlLib.TreeStyleConstants.tvwTreelinesPlusMinusPictureText
-		withExpr.Indentation = 2
-		withExpr.LabelEdit = VBLibrary.MSComctlLib.LabelEditConstants.tvwManual
-		oNode = withExpr.Nodes.Add(Nothing, 2, "Root", If(MATRBib.PROP.Candidato = 1, "Candidatos", "Colaboradores") & If(MATRBib.PROP.FilialNro = 0, " - Empresa", " - Filial " & VBLibrary.VB6Methods.Format6(MATRBib.PROP.FilialNro, "000#", 0, 0)), 0, 0)
-		
-		oNode.Image = 3
-		oNode.Expanded = True
+		sIniciaArvore()
 		
 		' The argument of each mode: the block's key, the name with the wildcard after it (starting
 		' with) or around it (anywhere), the CPF, or the selection process.
@@ -512,6 +504,24 @@ SaiErro:
 		
 	End Sub
 	
+	''' <summary>
+	''' Empties TWPessoa and adds its root: the company or the chosen branch.
+	''' </summary>
+	Private Sub sIniciaArvore()
+		Dim oNode As VBLibrary.VB6Node
+		
+        Dim withExpr As VBLibrary.VB6TreeView = Me.TWPessoa
+        withExpr.Nodes.Clear()
+        withExpr.Style = VBLibrary.MSComctlLib.TreeStyleConstants.tvwTreelinesPlusMinusPictureText
+		withExpr.Indentation = 2
+		withExpr.LabelEdit = VBLibrary.MSComctlLib.LabelEditConstants.tvwManual
+		' Format6 with "000#" pads the branch to four digits, so branch 5 shows as "Filial 0005".
+		oNode = withExpr.Nodes.Add(Nothing, 2, "Root", If(MATRBib.PROP.Candidato = 1, "Candidatos", "Colaboradores") & If(MATRBib.PROP.FilialNro = 0, " - Empresa", " - Filial " & VBLibrary.VB6Methods.Format6(MATRBib.PROP.FilialNro, "000#", 0, 0)), 0, 0)
+		
+		oNode.Image = 3
+		oNode.Expanded = True
+	End Sub
+	
 	Private Sub sMontaListaInd()
 		
 		Dim oNode As VBLibrary.VB6Node
@@ -530,16 +540,7 @@ SaiErro:
 		
 		Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbHourglass
         
-        Dim withExpr As VBLibrary.VB6TreeView = Me.TWPessoa
-        withExpr.Nodes.Clear()
-        withExpr.Style = VBLibrary.MSComctlLib.TreeStyleConstants.tvwTreelinesPlusMinusPictureText
-		withExpr.Indentation = 2
-		withExpr.LabelEdit = VBLibrary.MSComctlLib.LabelEditConstants.tvwManual
-		' Format6 with "000#" pads the branch to four digits, so branch 5 shows as "Filial 0005".
-		oNode = withExpr.Nodes.Add(Nothing, 2, "Root", If(MATRBib.PROP.Candidato = 1, "Candidatos", "Colaboradores") & If(MATRBib.PROP.FilialNro = 0, " - Empresa", " - Filial " & VBLibrary.VB6Methods.Format6(MATRBib.PROP.FilialNro, "000#", 0, 0)), 0, 0)
-		
-		oNode.Image = 3
-		oNode.Expanded = True
+		sIniciaArvore()
 		
         With MATRBib.oMatr
 			.CodEmpresa = MATRBib.PROP.CodigoEmpresa
