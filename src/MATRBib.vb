@@ -132,7 +132,7 @@ Module MATRBib
                     End While
                 End With
             Next
-            mRestr = mRestr & ")"
+            If mRestr <> "" Then mRestr = mRestr & ")"
 
         End If
 
@@ -543,7 +543,12 @@ l1:
             mvarRetorno = 1
         Else
             mvarDset.MoveNext()
-            If mvarDset.EOF Then
+            If Err.Number <> 0 Then
+                mvarCodErro = Err.Number
+                mvarMsgErro = Err.Description
+                mvarTipoErro = crEnumTipoErro.crErroTratado
+                mvarRetorno = 2
+            ElseIf mvarDset.EOF Then
                 mvarRetorno = 1
             Else
                 sMoveDados(pQual)

@@ -890,7 +890,7 @@ TrataErro:
 	
 	Private Sub txMatricula_KeyPress(ByRef KeyAscii As Short) Handles txMatricula.KeyPress
 		If KeyAscii = 13 Then
-			cmdBusca_Click()
+			cmdBuscaMat_Click()
 		End If
 	End Sub
 	

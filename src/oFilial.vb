@@ -100,6 +100,9 @@ Friend Class oFilial
 Dim oCmd  As New ADODB.Command
 Dim sSQL  As String
 
+    If Not (mvarDset Is Nothing) Then
+        mvarDset.Close()
+    End If
     mvarDset = Nothing
 
     sSQL = "SELECT F.filNroFilial, F.filNome FROM FILIAL F"
@@ -165,7 +168,12 @@ Trata_Erro:
     End If
 
     mvarDset.MoveNext()
-    If mvarDset.EOF Then
+    If Err.Number <> 0 Then
+        mvarCodErro = Err.Number
+        mvarMsgErro = Err.Description
+        mvarTipoErro = 0
+        mvarRetorno = 2
+    ElseIf mvarDset.EOF Then
         mvarRetorno = 1
     Else
         sMoveDados()

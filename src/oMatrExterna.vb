@@ -519,7 +519,11 @@ L0:
             End If
         End With
 
-        sMoveDados()
+        If mvarDset.EOF Then
+            mvarRetorno = 1
+        Else
+            sMoveDados()
+        End If
 
         Exit Sub
 L0:
@@ -808,7 +812,12 @@ L0:
         End If
 
         mvarDset.MoveNext()
-        If mvarDset.EOF Then
+        If Err.Number <> 0 Then
+            mvarCodErro = Err.Number
+            mvarMsgErro = Err.Description
+            mvarTipoErro = crEnumTipoErro.crVB
+            mvarRetorno = 2
+        ElseIf mvarDset.EOF Then
             mvarRetorno = 1
         Else
             sMoveDados()
@@ -820,6 +829,9 @@ L0:
 
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        If Not (mvarDset Is Nothing) Then
+            mvarDset.Close()
+        End If
         mvarDset = Nothing
 
     End Sub

@@ -226,6 +226,9 @@ Dim sWhere As String
           
     sSQL = ""
     sWhere = ""
+    If Not (mvarDset Is Nothing) Then
+        mvarDset.Close()
+    End If
     mvarDset = Nothing
     
     ' The user's profiles limit the types only when Supervisor is nonzero and TipoRestricao is 2
@@ -332,7 +335,12 @@ Trata_Erro:
     End If
      
     mvarDset.MoveNext()
-    If mvarDset.EOF Then
+    If Err.Number <> 0 Then
+        mvarCodErro = Err.Number
+        mvarMsgErro = Err.Description
+        mvarTipoErro = 0
+        mvarRetorno = 2
+    ElseIf mvarDset.EOF Then
         mvarRetorno = 1
     Else
         sMoveDados()

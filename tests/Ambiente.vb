@@ -152,7 +152,7 @@ Public Class Hospedeiro
         Ctl.CR_iDBClasse = 2
         Ctl.CR_iCodEmpresa = pEmpresa
         Ctl.CR_iUsrID = pUsuario
-        Ctl.CR_iUsrSupervisor = pSupervisor
+        If pSupervisor <> -1 Then Ctl.CR_iUsrSupervisor = pSupervisor
         Ctl.CR_iUsrGrupo = 0
         Ctl.CR_iUsrRestricao = pRestricao
     End Sub

@@ -49,6 +49,13 @@ Public Class ControleTests
             Assert.Equal(3, h.Ctl.CR_oCodPessoa)
             Assert.Equal({128}, h.Erros)
         End Using
+        ' No department granted: no clause, and the lookup runs.
+        Using h As New Hospedeiro(pRestricao:=3)
+            h.Ctl.CR_Inicializa()
+            Assert.Equal("", MATRBib.PROP.StringRestricao)
+            h.Busca("101")
+            Assert.Equal(2, h.Ctl.CR_oCodPessoa)
+        End Using
     End Sub
 
     <Fact>

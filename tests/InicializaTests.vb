@@ -21,7 +21,6 @@ Public Class InicializaTests
             Tuple.Create(Of Action(Of CRMATR), Integer)(Sub(c) c.CR_iDBClasse = -1, 1020),
             Tuple.Create(Of Action(Of CRMATR), Integer)(Sub(c) c.CR_iCodEmpresa = "", 616),
             Tuple.Create(Of Action(Of CRMATR), Integer)(Sub(c) c.CR_iUsrID = "", 1004),
-            Tuple.Create(Of Action(Of CRMATR), Integer)(Sub(c) c.CR_iUsrSupervisor = -1, 1008),
             Tuple.Create(Of Action(Of CRMATR), Integer)(Sub(c) c.CR_iUsrRestricao = -1, 1026),
             Tuple.Create(Of Action(Of CRMATR), Integer)(Sub(c) c.CR_iTipoDePessoa = crEnumTipoPessoa.cr2PessoaJuridica, 1050),
             Tuple.Create(Of Action(Of CRMATR), Integer)(Sub(c) c.CR_iCodEmpresa = "03", 149)}
@@ -33,6 +32,11 @@ Public Class InicializaTests
                 Assert.False(h.Caixa.Enabled)
             End Using
         Next
+        ' A host that never sets the supervisor flag.
+        Using h As New Hospedeiro(pSupervisor:=-1)
+            Assert.False(h.Ctl.CR_Inicializa())
+            Assert.Equal(1008, h.Ctl.CR_oCodErro)
+        End Using
     End Sub
 
     <Fact>

@@ -121,7 +121,7 @@ Public Class PesquisaTests
                                                  m.Close()
                                              End Sub, "Crítica")
                             f.txMatricula.Text = "1x"
-                            Clica(f.cmdBuscaMat)
+                            Tecla(f.txMatricula, ChrW(13))
                             Assert.Equal({"CARLA DIAS"}, Pessoas(f.TWPessoa))
                             Clica(f.cmdOK)
                         End Sub)
