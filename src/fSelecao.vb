@@ -463,7 +463,7 @@ TrataErro:
 				' added the first time the type comes.
 				If InStr(sTipos, "|" & sTpPess & "|") = 0 Then
 					sTipos = sTipos & "|" & sTpPess & "|"
-					oNodeP = TWPessoa.Nodes.Add("Root", 4, "T" & sTpPess, .TipoPessoa & "-" & .TipoPessoaDenominacao, 0, 0)
+					oNodeP = TWPessoa.Nodes.Add("Root", VBLibrary.MSComctlLib.TreeRelationshipConstants.tvwChild, "T" & sTpPess, .TipoPessoa & "-" & .TipoPessoaDenominacao, 0, 0)
 					oNodeP.Tag = sTpPess
 					oNodeP.Image = 4
 					sSetArgBloco(sTpPess, 0, sChave)
@@ -479,7 +479,7 @@ TrataErro:
 				Else
 					sSituacao = ""
 				End If
-				oNode = TWPessoa.Nodes.Add("T" & sTpPess, 4, "P" & sTpPess & CStr(.CodPessoa), sSituacao & "(" & CStr(.NroMatrExterno) & ")-" & .NomeExtenso, 0, 0)
+				oNode = TWPessoa.Nodes.Add("T" & sTpPess, VBLibrary.MSComctlLib.TreeRelationshipConstants.tvwChild, "P" & sTpPess & CStr(.CodPessoa), sSituacao & "(" & CStr(.NroMatrExterno) & ")-" & .NomeExtenso, 0, 0)
 				oNode.Tag = CStr(.CodPessoa)
 				oNode.Image = 1
 				oNode.Expanded = True
@@ -496,7 +496,7 @@ TrataErro:
 TrataErro: 
 		MATRBib.PROP.CodErro = Err.Number
 		MATRBib.PROP.MsgErro = Err.Description
-		MATRBib.PROP.TipoErro = 0
+		MATRBib.PROP.TipoErro = crEnumTipoErro.cr0Sistema
 SaiErro: 
 		MATRBib.PROP.Retorno = 1
 		Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
@@ -555,7 +555,7 @@ SaiErro:
 			If .Retorno = 1 Then
 				MATRBib.PROP.CodErro = 128
 				MATRBib.PROP.MsgErro = ""
-                MATRBib.PROP.TipoErro = 1
+                MATRBib.PROP.TipoErro = crEnumTipoErro.cr1Interno
 				
 				GoTo SaiErro
 			ElseIf .Retorno = 2 Then 
@@ -571,7 +571,7 @@ SaiErro:
 				' A type node is added only when the type differs from the previous row, so the
 				' rows are expected to come grouped by person type.
 				If sTpPessAnt <> sTpPess Then
-					oNodeP = TWPessoa.Nodes.Add("Root", 4, "T" & sTpPess, .TipoPessoa & "-" & .TipoPessoaDenominacao, 0, 0)
+					oNodeP = TWPessoa.Nodes.Add("Root", VBLibrary.MSComctlLib.TreeRelationshipConstants.tvwChild, "T" & sTpPess, .TipoPessoa & "-" & .TipoPessoaDenominacao, 0, 0)
 					oNodeP.Tag = sTpPess
 					oNodeP.Image = 4
 					sTpPessAnt = sTpPess
@@ -590,7 +590,7 @@ SaiErro:
 				' Person keys are "P" + type + CodPessoa, under the type node "T" + type.
 				' NodeClick tells the two apart by the first letter and reads the type back from
 				' the parent's Tag.
-				oNode = TWPessoa.Nodes.Add("T" & sTpPess, 4, "P" & sTpPess & CStr(.CodPessoa), sSituacao & "(" & CStr(.NroMatrExterno) & ")-" & .NomeExtenso, 0, 0)
+				oNode = TWPessoa.Nodes.Add("T" & sTpPess, VBLibrary.MSComctlLib.TreeRelationshipConstants.tvwChild, "P" & sTpPess & CStr(.CodPessoa), sSituacao & "(" & CStr(.NroMatrExterno) & ")-" & .NomeExtenso, 0, 0)
 				oNode.Tag = CStr(.CodPessoa)
 				oNode.Image = 1
 				oNode.Expanded = True
@@ -607,7 +607,7 @@ SaiErro:
 TrataErro: 
 		MATRBib.PROP.CodErro = Err.Number
 		MATRBib.PROP.MsgErro = Err.Description
-		MATRBib.PROP.TipoErro = 0
+		MATRBib.PROP.TipoErro = crEnumTipoErro.cr0Sistema
 SaiErro: 
 		MATRBib.PROP.Retorno = 1
 		Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
@@ -834,7 +834,7 @@ SaiErro:
 				If .Retorno = 1 Then
 					MATRBib.PROP.CodErro = 128
 					MATRBib.PROP.MsgErro = ""
-					MATRBib.PROP.TipoErro = 1
+					MATRBib.PROP.TipoErro = crEnumTipoErro.cr1Interno
 					MATRBib.PROP.Retorno = 1
 					
 					Exit Sub
@@ -857,7 +857,7 @@ SaiErro:
 TrataErro: 
 		MATRBib.PROP.CodErro = Err.Number
 		MATRBib.PROP.MsgErro = Err.Description
-		MATRBib.PROP.TipoErro = 0
+		MATRBib.PROP.TipoErro = crEnumTipoErro.cr0Sistema
 		MATRBib.PROP.Retorno = 1
 		VBLibrary.VB6Methods.Unload6(Me)
 		

@@ -136,7 +136,7 @@ Dim sSQL  As String
 Trata_Erro:
     mvarCodErro = Err.Number
     mvarMsgErro = Err.Description
-    mvarTipoErro = 0
+    mvarTipoErro = crEnumTipoErro.cr0Sistema
     mvarRetorno = 2
 
     End Sub
@@ -154,7 +154,7 @@ Trata_Erro:
 Trata_Erro:
     mvarCodErro = Err.Number
     mvarMsgErro = Err.Description
-    mvarTipoErro = 0
+    mvarTipoErro = crEnumTipoErro.cr0Sistema
     mvarRetorno = 2
     End Sub
 
@@ -171,7 +171,7 @@ Trata_Erro:
     If Err.Number <> 0 Then
         mvarCodErro = Err.Number
         mvarMsgErro = Err.Description
-        mvarTipoErro = 0
+        mvarTipoErro = crEnumTipoErro.cr0Sistema
         mvarRetorno = 2
     ElseIf mvarDset.EOF Then
         mvarRetorno = 1

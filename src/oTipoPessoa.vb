@@ -48,7 +48,7 @@ Dim RS    As ADODB.Recordset
       Else
         mvarCodErro = 1019
         mvarMsgErro = .CR_MsgErro
-        mvarTipoErro = 1
+        mvarTipoErro = crEnumTipoErro.cr1Interno
         GoTo Saida
       End If
     End With
@@ -66,7 +66,7 @@ Saida:
 Trata_Erro:
       mvarCodErro = Err.Number
       mvarMsgErro = Err.Description
-      mvarTipoErro = 0
+      mvarTipoErro = crEnumTipoErro.cr0Sistema
       GetParamGlobal = ""
       Resume Saida
   
@@ -90,7 +90,7 @@ Dim RS    As ADODB.Recordset
       Else
         mvarCodErro = 1019
         mvarMsgErro = .CR_MsgErro
-        mvarTipoErro = 1
+        mvarTipoErro = crEnumTipoErro.cr1Interno
         GoTo Saida
       End If
     End With
@@ -106,7 +106,7 @@ Saida:
 Trata_Erro:
       mvarCodErro = Err.Number
       mvarMsgErro = Err.Description
-      mvarTipoErro = 0
+      mvarTipoErro = crEnumTipoErro.cr0Sistema
       GetParamEmpresa = ""
       Resume Saida
   
@@ -263,7 +263,7 @@ Dim sWhere As String
       Else
         mvarCodErro = 1019
         mvarMsgErro = .CR_MsgErro
-        mvarTipoErro = 1
+        mvarTipoErro = crEnumTipoErro.cr1Interno
         mvarRetorno = 2
         Exit Sub
       End If
@@ -283,7 +283,7 @@ Dim sWhere As String
 Trata_Erro:
     mvarCodErro = Err.Number
     mvarMsgErro = Err.Description
-    mvarTipoErro = 0
+    mvarTipoErro = crEnumTipoErro.cr0Sistema
     mvarRetorno = 2
     
     End Sub
@@ -317,7 +317,7 @@ Trata_Erro:
 Trata_Erro:
     mvarCodErro = Err.Number
     mvarMsgErro = Err.Description
-    mvarTipoErro = 0
+    mvarTipoErro = crEnumTipoErro.cr0Sistema
     mvarRetorno = 2
     End Sub
                      
@@ -338,7 +338,7 @@ Trata_Erro:
     If Err.Number <> 0 Then
         mvarCodErro = Err.Number
         mvarMsgErro = Err.Description
-        mvarTipoErro = 0
+        mvarTipoErro = crEnumTipoErro.cr0Sistema
         mvarRetorno = 2
     ElseIf mvarDset.EOF Then
         mvarRetorno = 1
@@ -366,7 +366,7 @@ Dim RS    As ADODB.Recordset
       Else
         mvarCodErro = 1019
         mvarMsgErro = .CR_MsgErro
-        mvarTipoErro = 1
+        mvarTipoErro = crEnumTipoErro.cr1Interno
         GoTo Saida
       End If
     End With
@@ -380,7 +380,7 @@ Saida:
 Trata_Erro:
       mvarCodErro = Err.Number
       mvarMsgErro = Err.Description
-      mvarTipoErro = 0
+      mvarTipoErro = crEnumTipoErro.cr0Sistema
       GetCodAgrup = ""
       Resume Saida
   
@@ -409,7 +409,7 @@ Dim sIVAg As String
       Else
         mvarCodErro = 1019
         mvarMsgErro = .CR_MsgErro
-        mvarTipoErro = 1
+        mvarTipoErro = crEnumTipoErro.cr1Interno
         GoTo Saida
       End If
     End With
@@ -429,7 +429,7 @@ Saida:
 Trata_Erro:
       mvarCodErro = Err.Number
       mvarMsgErro = Err.Description
-      mvarTipoErro = 0
+      mvarTipoErro = crEnumTipoErro.cr0Sistema
       UnicoAgrupMatr = ""
       Resume Saida
   
