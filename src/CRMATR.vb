@@ -338,7 +338,6 @@ Public Class CRMATR
             Return goConexao
         End Get
         Set(ByVal Value As Connection)
-            goConexao = New Connection
             goConexao = Value
         End Set
     End Property

@@ -54,7 +54,7 @@ Partial Class fPickList
             ' MontaSet and LeProximo set Retorno nonzero once no record is left. An empty set
             ' shows only the header and blank rows.
             Do While .Retorno = 0
-                grSel.Row = CInt(iRow)
+                grSel.Row = iRow
                 grSel.Col = 0
                 grSel.CellAlignment = VBLibrary.MSFlexGridLib.AlignmentSettings.flexAlignLeftBottom
                 grSel.Text = .Codigo

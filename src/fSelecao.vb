@@ -58,12 +58,10 @@ TrataErro:
 	Private Function fTamanhoBloco(ByVal pTamanho As Short) As Short
 		Dim sValor As String
 		Dim lTamanho As Short
-		Dim oRegMgr As CRRegMgr80.CRRegistry
 		
 		On Error GoTo TrataErro
 		sValor = ""
-        oRegMgr = MATRBib.oReg
-		With oRegMgr
+		With MATRBib.oReg
 			.CR_HKEY = CRRegMgr80.crEnumTipoHKEY.CR_HKEY_LOCAL_MACHINE
 			.CR_PermanentKey = "SOFTWARE"
 			.CR_SubKey = "Humanus\8.0"
@@ -83,8 +81,7 @@ TrataErro:
 				fTamanhoBloco = lTamanho
 			Else
 				sValor = CStr(pTamanho)
-                Dim vRet As Short
-                vRet = .CR_GravaValor("Opcoes", "TamBlocoBusca", sValor)
+                .CR_GravaValor("Opcoes", "TamBlocoBusca", sValor)
 				fTamanhoBloco = pTamanho
 			End If
 		End With 
@@ -300,7 +297,6 @@ TrataErro:
 
 	
 	Private Sub cmdPlist_Click(ByRef Index As Short)
-		Dim oProp As SolvaVia.oSelect
 		
 		On Error Resume Next
         MATRBib.PROP.PLModoOperacao = Index
@@ -321,27 +317,25 @@ TrataErro:
 		' Shown modally. The previous choice was cleared above, so a cancel leaves the field
 		' empty. Retorno 0 is a pick, 1 an error, and any other value is ignored.
 		My.Forms.fPickList.Show(1, Nothing)
-        oProp = MATRBib.PROP
 		
-		If oProp.Retorno = 0 Then
+		If MATRBib.PROP.Retorno = 0 Then
 			If Index = 0 Then
-				mvarCodCargo = oProp.PLCodRetorno
-				txSelCargo.Text = oProp.PLDescricao
+				mvarCodCargo = MATRBib.PROP.PLCodRetorno
+				txSelCargo.Text = MATRBib.PROP.PLDescricao
 			ElseIf Index = 1 Then 
-				mvarCodLotac = oProp.PLCodRetorno
-				txSelLotacao.Text = oProp.PLDescricao
+				mvarCodLotac = MATRBib.PROP.PLCodRetorno
+				txSelLotacao.Text = MATRBib.PROP.PLDescricao
 			ElseIf Index = 3 Then 
-				mvarCodProcSeletivo = oProp.PLCodRetorno
-				txCdProcesso.Text = oProp.PLDescricao
+				mvarCodProcSeletivo = MATRBib.PROP.PLCodRetorno
+				txCdProcesso.Text = MATRBib.PROP.PLDescricao
 				mvarModoBusca = 3
 				mvarOperBloco = False
 				sMontaLista()
 			End If
-		ElseIf oProp.Retorno = 1 Then 
-			VBLibrary.VB6Methods.MsgBox6(CStr(oProp.CodErro) & "-" & oProp.MsgErro, MsgBoxStyle.Critical, "Seleção")
+		ElseIf MATRBib.PROP.Retorno = 1 Then 
+			VBLibrary.VB6Methods.MsgBox6(CStr(MATRBib.PROP.CodErro) & "-" & MATRBib.PROP.MsgErro, MsgBoxStyle.Critical, "Seleção")
 		End If
 		
-		oProp = Nothing
 		SSTab1.Enabled = True
 	End Sub
 	
@@ -430,7 +424,7 @@ TrataErro:
 				.TipoPessoa = MATRBib.PROP.TipoPessoaCodigo
 			End If
 			.Candidato = MATRBib.PROP.Candidato
-			.SetUltSit = CShort(MATRBib.PROP.ModoSituacao)
+			.SetUltSit = MATRBib.PROP.ModoSituacao
 			.CodCargo = mvarCodCargo
 			.CodLotacao = mvarCodLotac
 			.RelDtAdm = mvarRelAdm
@@ -510,13 +504,12 @@ SaiErro:
 	Private Sub sIniciaArvore()
 		Dim oNode As VBLibrary.VB6Node
 		
-        Dim withExpr As VBLibrary.VB6TreeView = Me.TWPessoa
-        withExpr.Nodes.Clear()
-        withExpr.Style = VBLibrary.MSComctlLib.TreeStyleConstants.tvwTreelinesPlusMinusPictureText
-		withExpr.Indentation = 2
-		withExpr.LabelEdit = VBLibrary.MSComctlLib.LabelEditConstants.tvwManual
+        TWPessoa.Nodes.Clear()
+        TWPessoa.Style = VBLibrary.MSComctlLib.TreeStyleConstants.tvwTreelinesPlusMinusPictureText
+		TWPessoa.Indentation = 2
+		TWPessoa.LabelEdit = VBLibrary.MSComctlLib.LabelEditConstants.tvwManual
 		' Format6 with "000#" pads the branch to four digits, so branch 5 shows as "Filial 0005".
-		oNode = withExpr.Nodes.Add(Nothing, 2, "Root", If(MATRBib.PROP.Candidato = 1, "Candidatos", "Colaboradores") & If(MATRBib.PROP.FilialNro = 0, " - Empresa", " - Filial " & VBLibrary.VB6Methods.Format6(MATRBib.PROP.FilialNro, "000#", 0, 0)), 0, 0)
+		oNode = TWPessoa.Nodes.Add(Nothing, 2, "Root", If(MATRBib.PROP.Candidato = 1, "Candidatos", "Colaboradores") & If(MATRBib.PROP.FilialNro = 0, " - Empresa", " - Filial " & VBLibrary.VB6Methods.Format6(MATRBib.PROP.FilialNro, "000#", 0, 0)), 0, 0)
 		
 		oNode.Image = 3
 		oNode.Expanded = True
@@ -547,7 +540,7 @@ SaiErro:
 			.NroFilial = MATRBib.PROP.FilialNro
 			.TipoPessoa = MATRBib.PROP.TipoPessoaCodigo
 			.Candidato = MATRBib.PROP.Candidato
-			.SetUltSit = CShort(MATRBib.PROP.ModoSituacao)
+			.SetUltSit = MATRBib.PROP.ModoSituacao
 			.MontaSetInd(CInt(txMatricula.Text))
 			
 			' Retorno 1 is reported as error 128 with TipoErro 1, and Retorno 2 passes on the
@@ -846,7 +839,7 @@ SaiErro:
                 MATRBib.PROP.UltimaSituacao = .UltSituacao
                 MATRBib.PROP.CodLotacao = .CodLotacao
                 MATRBib.PROP.Reserva = .Reserva
-                MATRBib.CR_sBuscaDadosTpPess((mvarTipoPessoa))
+                MATRBib.CR_sBuscaDadosTpPess(mvarTipoPessoa)
                 MATRBib.PROP.Retorno = 0
 				VBLibrary.VB6Methods.Unload6(Me)
 			End With 
