@@ -270,7 +270,7 @@ l1:
                 If Trim(sCodCust) = "CST0007" Then
                     If InStr(mCodTpPessValidos, .CodTipoPessoa) = 0 Then
                         ' Skipped rows leave mCodTpPessAtu unchanged.
-                        GoTo ProximoRegistroNaoChegado
+                        GoTo ProximoRegistro
                     End If
                 End If
                 ' As with branches, only adjacent repeats of a type code are collapsed.
@@ -284,7 +284,7 @@ l1:
                     Q = Q + 1
                     mCodTpPessAtu = .CodTipoPessoa
                 End If
-ProximoRegistroNaoChegado:
+ProximoRegistro:
                 .LeProximo()
             Loop
 

@@ -26,7 +26,7 @@ Friend Class fSelecao
     Dim mvarMaxArg As String = ""
     Dim mvarNomeReduz As Short
     Dim mvarLoading As Boolean
-    Dim mvarNoResise As Boolean
+    Dim mvarNoResize As Boolean
     Dim mvarStart As Boolean
     Dim mvarCodProcSeletivo As String = ""
 	
@@ -634,7 +634,7 @@ SaiErro:
 		frBusca.Enabled = False
 		' While this is set, the option buttons change state without starting a search.
 		mvarLoading = True
-		mvarNoResise = False
+		mvarNoResize = False
 		mvarStart = True
         optSelecao(MATRBib.PROP.ModoSituacao).Value = True
 

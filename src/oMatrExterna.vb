@@ -599,12 +599,12 @@ L1:
 
         Dim strSQL As String
 
-        Dim X As String
+        Dim strSQLSelect As String
         Dim strSQLSoma As String
-        Dim iTotPonto As Short
+        Dim iPosProxVirg As Short
         Dim iPosVirg As Short
         Dim J As Short
-        Dim M() As String
+        Dim strTpPessFolha() As String
         Dim K As Short
         Dim strCandFunc As String
         Dim strCandFuncCampos As String
@@ -612,7 +612,7 @@ L1:
 
         lngTotal = 0
         strSQL = ""
-        X = ""
+        strSQLSelect = ""
         BuscaMatricula = 0
 
         mvarDset = Nothing
@@ -677,41 +677,41 @@ L1:
             iPosVirg = 1
             Do
                 K = K + 1
-                iTotPonto = InStr(iPosVirg, TpPessVincFolha, ",")
-                If iTotPonto = 0 Then
+                iPosProxVirg = InStr(iPosVirg, TpPessVincFolha, ",")
+                If iPosProxVirg = 0 Then
                     Exit Do
                 End If
-                ReDim Preserve M(K)
-                M(K) = Mid(TpPessVincFolha, iPosVirg, iTotPonto - iPosVirg)
-                iPosVirg = iTotPonto + 1
+                ReDim Preserve strTpPessFolha(K)
+                strTpPessFolha(K) = Mid(TpPessVincFolha, iPosVirg, iPosProxVirg - iPosVirg)
+                iPosVirg = iPosProxVirg + 1
             Loop
 
-            ReDim Preserve M(K)
+            ReDim Preserve strTpPessFolha(K)
             If K = 1 Then
-                M(K) = Mid(TpPessVincFolha, 1)
+                strTpPessFolha(K) = Mid(TpPessVincFolha, 1)
             Else
-                M(K) = Mid(TpPessVincFolha, iPosVirg)
+                strTpPessFolha(K) = Mid(TpPessVincFolha, iPosVirg)
             End If
 
-            For J = 1 To UBound6(M, 1)
+            For J = 1 To UBound6(strTpPessFolha, 1)
                 If J = 1 Then
-                    If J = UBound6(M, 1) Then
-                        strSQL = strSQL & " AND (pesTipoPessoa = $[" & M(J) & "])"
+                    If J = UBound6(strTpPessFolha, 1) Then
+                        strSQL = strSQL & " AND (pesTipoPessoa = $[" & strTpPessFolha(J) & "])"
                     Else
-                        strSQL = strSQL & " AND (pesTipoPessoa = $[" & M(J) & "]"
+                        strSQL = strSQL & " AND (pesTipoPessoa = $[" & strTpPessFolha(J) & "]"
                     End If
                 Else
-                    If J = UBound6(M, 1) Then
-                        strSQL = strSQL & " OR pesTipoPessoa = $[" & M(J) & "])"
+                    If J = UBound6(strTpPessFolha, 1) Then
+                        strSQL = strSQL & " OR pesTipoPessoa = $[" & strTpPessFolha(J) & "])"
                     Else
-                        strSQL = strSQL & " OR pesTipoPessoa = $[" & M(J) & "]"
+                        strSQL = strSQL & " OR pesTipoPessoa = $[" & strTpPessFolha(J) & "]"
                     End If
                 End If
             Next J
         End If
 
-        X = "SELECT COUNT(ME.mteNroMatrExterno) AS C "
-        strSQLSoma = X & strSQL
+        strSQLSelect = "SELECT COUNT(ME.mteNroMatrExterno) AS C "
+        strSQLSoma = strSQLSelect & strSQL
 
         With oSql
             If .CR_Traduz(strSQLSoma, False) = True Then
@@ -731,12 +731,12 @@ L1:
             Exit Function
         End If
 
-        X = "SELECT ME.*,PES.pesTipoPessoa,TP.tppDenominacao" & strCandFuncCampos & strSQL
-        X = X & " ORDER BY ME.mteNroFilial ASC,PES.pesTipoPessoa ASC,ME.mteNomeExtenso ASC"
+        strSQLSelect = "SELECT ME.*,PES.pesTipoPessoa,TP.tppDenominacao" & strCandFuncCampos & strSQL
+        strSQLSelect = strSQLSelect & " ORDER BY ME.mteNroFilial ASC,PES.pesTipoPessoa ASC,ME.mteNomeExtenso ASC"
 
 
         With oSql
-            If .CR_Traduz(X, False) = True Then
+            If .CR_Traduz(strSQLSelect, False) = True Then
                 mvarDset = mvarCn.Execute(.CR_SQLGerado, , 0)
             Else
                 mvarCodErro = 1019

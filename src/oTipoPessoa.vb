@@ -398,11 +398,11 @@ Dim sSQL  As String
 Dim RS    As ADODB.Recordset
 
 Dim iReg  As Short
-Dim sIVAg As String
+Dim sCodAgrup As String
     
     sSQL = "SELECT Distinct TP.tppCodAgrupMatr FROM TIPO_PESSOA TP"
     UnicoAgrupMatr = ""
-    sIVAg = ""
+    sCodAgrup = ""
     With oSql
       If .CR_Traduz(sSQL, False) Then
           RS = mvarCn.Execute(.CR_SQLGerado, , 0)
@@ -416,11 +416,11 @@ Dim sIVAg As String
     iReg = 0
     Do While Not RS.EOF
         iReg = iReg + 1
-        sIVAg = RS.Fields("tppCodAgrupMatr").Value
+        sCodAgrup = RS.Fields("tppCodAgrupMatr").Value
         RS.MoveNext()
     Loop
     If iReg = 1 Then
-        UnicoAgrupMatr = sIVAg
+        UnicoAgrupMatr = sCodAgrup
     End If
 Saida:
       RS = Nothing
